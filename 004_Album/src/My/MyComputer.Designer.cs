@@ -1,0 +1,14 @@
+namespace Album.My
+{
+    using System.CodeDom.Compiler;
+    using System.ComponentModel;
+    using System.Diagnostics;
+
+    [EditorBrowsable(EditorBrowsableState.Never), GeneratedCode("MyTemplate", "8.0.0.0")]
+    internal class MyComputer : Microsoft.VisualBasic.Devices.Computer
+    {
+        [EditorBrowsable(EditorBrowsableState.Never), DebuggerHidden]
+        public MyComputer() : base()
+        { }
+    }
+}
