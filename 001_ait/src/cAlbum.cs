@@ -93,7 +93,7 @@ namespace ait
                     var img = Thumbs.GenerateThumb(Conversions.ToString(_ImageCollectionOfFilenames[i]));
                     // Saved without a format argument, so the encoding follows the Image default
                     // rather than the .jpg extension.
-                    img.Save(_AlbumDir + @"Thumbs\" + i.ToString() + ".jpg");
+                    img.Save((_AlbumDir + @"Thumbs\" + i.ToString() + ".jpg").Replace('\\', Path.DirectorySeparatorChar));
                 }
 
                 Console.WriteLine("Writing html.");

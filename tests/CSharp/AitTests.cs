@@ -1,20 +1,137 @@
+using System;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
+using System.Threading;
 using Xunit;
 
 namespace Tests
 {
     public class AitTests
     {
-        [Fact]
-        public void ScaleHalvesTheImage()
+        private readonly string dir = Path.Combine(Path.GetTempPath(), "ait-" + Guid.NewGuid().ToString("N"));
+
+        public AitTests()
         {
-            string file = Path.Combine(Path.GetTempPath(), "scale.png");
-            new Bitmap(200, 100).Save(file, ImageFormat.Png);
-            ait.mMain.Main(new[] { "--scale", file, "50" });
+            Directory.CreateDirectory(dir);
+        }
+
+        // A 200x100 picture of one colour, R=200 G=100 B=50, in the test's own folder.
+        private string Picture(string name, ImageFormat format)
+        {
+            string file = Path.Combine(dir, name);
+            using (var b = new Bitmap(200, 100))
+            {
+                using (var g = Graphics.FromImage(b))
+                    g.Clear(Color.FromArgb(200, 100, 50));
+                b.Save(file, format);
+            }
+            return file;
+        }
+
+        private static string Run(params string[] args)
+        {
+            var output = new StringWriter();
+            var console = Console.Out;
+            Console.SetOut(output);
+            try { ait.mMain.Main(args); }
+            finally { Console.SetOut(console); }
+            return output.ToString();
+        }
+
+        [Fact]
+        public void ScaleHalvesTheImageInItsFormat()
+        {
+            string file = Picture("scale.png", ImageFormat.Png);
+            Run("--scale", file, "50");
             using (var img = Image.FromFile(file))
+            {
                 Assert.Equal(new Size(100, 50), img.Size);
+                Assert.Equal(ImageFormat.Png, img.RawFormat);
+            }
+        }
+
+        [Fact]
+        public void BorderFramesTheImage()
+        {
+            string file = Picture("border.png", ImageFormat.Png);
+            Run("--border", file, "5", "Blue");
+            using (var img = new Bitmap(file))
+            {
+                Assert.Equal(new Size(210, 110), img.Size);
+                Assert.Equal(Color.Blue.ToArgb(), img.GetPixel(0, 0).ToArgb());
+                Assert.Equal(Color.Blue.ToArgb(), img.GetPixel(209, 109).ToArgb());
+                Assert.Equal(Color.FromArgb(200, 100, 50).ToArgb(), img.GetPixel(5, 5).ToArgb());
+            }
+        }
+
+        [Fact]
+        public void BlackAndWhiteWeighsTheChannels()
+        {
+            string file = Picture("bw.png", ImageFormat.Png);
+            Run("--bw", file);
+            using (var img = new Bitmap(file))
+                Assert.Equal(Color.FromArgb(124, 124, 124).ToArgb(), img.GetPixel(10, 10).ToArgb());
+        }
+
+        [Fact]
+        public void ConvertSavesBesideInTheNewFormat()
+        {
+            string file = Picture("convert.png", ImageFormat.Png);
+            Run("--convert", file, "bmp");
+            using (var img = Image.FromFile(Path.Combine(dir, "convert.bmp")))
+                Assert.Equal(ImageFormat.Bmp, img.RawFormat);
+        }
+
+        [Fact]
+        public void ConvertToAnUnknownFormatSaysSoAndWritesNothing()
+        {
+            string file = Picture("unknown.png", ImageFormat.Png);
+            string said = Run("--convert", file, "xyz");
+            Assert.Contains("xyz: Unsupported image format.", said);
+            Assert.False(File.Exists(Path.Combine(dir, "unknown.xyz")));
+        }
+
+        [Fact]
+        public void AlbumCopiesThumbsAndLinksEveryImage()
+        {
+            string src = Path.Combine(dir, "src");
+            string dest = Path.Combine(dir, "dest");
+            Directory.CreateDirectory(src);
+            Directory.CreateDirectory(dest);
+            File.Move(Picture("a.jpg", ImageFormat.Jpeg), Path.Combine(src, "a.jpg"));
+            File.Move(Picture("b.png", ImageFormat.Png), Path.Combine(src, "b.png"));
+            File.Copy(Path.Combine("..", "..", "..", "..", "..", "001_ait", "ait.config"), Path.Combine(dir, "ait.config"));
+            Environment.SetEnvironmentVariable("USERHOME", dir);
+
+            Run("--album", src, dest);
+
+            for (int i = 1; i <= 2; i++)
+            {
+                // The originals are copied on a thread of their own.
+                string original = Path.Combine(dest, "Original", i + ".jpg");
+                for (int wait = 0; wait < 100 && !File.Exists(original); wait++)
+                    Thread.Sleep(50);
+                Assert.True(File.Exists(original));
+                using (var thumb = Image.FromFile(Path.Combine(dest, "Thumbs", i + ".jpg")))
+                    Assert.Equal(128, thumb.Width);
+            }
+            string html = File.ReadAllText(Path.Combine(dest, "index.html"));
+            Assert.Contains("<title>Holiday 2026</title>", html);
+            Assert.Contains("content=\"Jane Doe\"", html);
+            Assert.Contains("<a href=\"Original\\2.jpg\"><img src=\"Thumbs\\2.jpg\"></a>", html);
+            Assert.DoesNotContain("Original\\3.jpg", html);
+            Assert.Contains("Album generation time", html);
+            Assert.Contains("Album generated with", html);
+        }
+
+        [Fact]
+        public void HelpIsPrintedWithNoArgumentAndAfterAMissingOne()
+        {
+            Assert.Contains("Usage:", Run());
+            string said = Run("--bw");
+            Assert.Contains("Error: ", said);
+            Assert.Contains("Usage:", said);
         }
     }
 }
