@@ -27,7 +27,7 @@ Public Class cGeneral
 
             Dim Temp As String
             Temp = Environment.GetEnvironmentVariable("TEMP")
-            Temp += "\img.bmp"
+            Temp += IO.Path.DirectorySeparatorChar & "img.bmp"
             img.Image.Save(Temp)
 
             Dim myBitmap As Bitmap
@@ -50,7 +50,7 @@ Public Class cGeneral
     Private Sub ConvertToGrayscale(ByVal source As Bitmap)
         Dim output As Bitmap = New Bitmap(source.Width, source.Height)
         BWimg = Environment.GetEnvironmentVariable("TEMP")
-        BWimg += "\foo.bmp"
+        BWimg += IO.Path.DirectorySeparatorChar & "foo.bmp"
 
         Dim j As Integer
         Dim i As Integer
