@@ -76,7 +76,7 @@ namespace Album
                         // Each image is saved at the size the ImageList holds it, so the thumbnail
                         // size is whatever the list was set to, named by its index, e.g. the third
                         // image becomes Thumbs\2.jpg.
-                        this._ImageCollection[i].Save(this._AlbumPath + @"Thumbs\" + i.ToString() + ".jpg", ImageFormat.Jpeg);
+                        this._ImageCollection[i].Save((this._AlbumPath + @"Thumbs\" + i.ToString() + ".jpg").Replace('\\', Path.DirectorySeparatorChar), ImageFormat.Jpeg);
                     }
                     int lastOriginal = this._ImageCollection.Count - 1;
                     for (int j = 0; j <= lastOriginal; j++)

@@ -7,28 +7,8 @@ using Xunit;
 
 namespace Tests
 {
-    public class AitTests
+    public class AitTests : TestFolder
     {
-        private readonly string dir = Path.Combine(Path.GetTempPath(), "ait-" + Guid.NewGuid().ToString("N"));
-
-        public AitTests()
-        {
-            Directory.CreateDirectory(dir);
-        }
-
-        // A 200x100 picture of one colour, R=200 G=100 B=50, in the test's own folder.
-        private string Picture(string name, ImageFormat format)
-        {
-            string file = Path.Combine(dir, name);
-            using (var b = new Bitmap(200, 100))
-            {
-                using (var g = Graphics.FromImage(b))
-                    g.Clear(Color.FromArgb(200, 100, 50));
-                b.Save(file, format);
-            }
-            return file;
-        }
-
         private static string Run(params string[] args)
         {
             var output = new StringWriter();
