@@ -56,9 +56,16 @@ namespace ait
         /// </summary>
         private void CopyOriginalImages()
         {
-            var loopTo = _ImageCollectionOfFilenames.Count;
-            for (int i = 1; i <= loopTo; i++)
-                File.Copy(Conversions.ToString(_ImageCollectionOfFilenames[i]), _AlbumDir + @"Original\" + i.ToString() + ".jpg", true);
+            try
+            {
+                var loopTo = _ImageCollectionOfFilenames.Count;
+                for (int i = 1; i <= loopTo; i++)
+                    File.Copy(Conversions.ToString(_ImageCollectionOfFilenames[i]), _AlbumDir + @"Original\" + i.ToString() + ".jpg", true);
+            }
+            catch (Exception ex)
+            {
+                Console.WriteLine(ex.Message);
+            }
         }
 
         /// <summary>
@@ -94,6 +101,7 @@ namespace ait
                     // Saved without a format argument, so the encoding follows the Image default
                     // rather than the .jpg extension.
                     img.Save((_AlbumDir + @"Thumbs\" + i.ToString() + ".jpg").Replace('\\', Path.DirectorySeparatorChar));
+                    img.Dispose();
                 }
 
                 Console.WriteLine("Writing html.");

@@ -40,7 +40,7 @@ namespace ait
                         // Weighted luma; for example R=200, G=100, B=50 gives 60+59+5.5=124.5,
                         // which rounds to 124 (banker's rounding).
                         p = (int)Math.Round(c.R * 0.3d + c.G * 0.59d + c.B * 0.11d);
-                        image.SetPixel(x, y, Color.FromArgb(p, p, p));
+                        image.SetPixel(x, y, Color.FromArgb(c.A, p, p, p));
                     }
                 }
 

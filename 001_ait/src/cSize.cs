@@ -62,10 +62,10 @@ namespace ait
             {
                 _image.Save(_imageFilename, _imgFormat);
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                var e = ex;
-                Console.WriteLine(e.Message);
+                // Scale's catch reports the error, so it does not say the image was saved.
+                throw;
             }
         }
     }

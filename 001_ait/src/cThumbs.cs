@@ -23,7 +23,6 @@ namespace ait
             int height;
             Bitmap image;
             Graphics g;
-            // The source image is not disposed here and stays locked until it is collected.
             var sourceImage = Image.FromFile(filename);
             height = sourceImage.Height;
             int thumbWidth = maxWidthInPx;
@@ -34,6 +33,8 @@ namespace ait
             image = new Bitmap(thumbWidth, thumbHeight);
             g = Graphics.FromImage(image);
             g.DrawImage(sourceImage, 0, 0, image.Width + 1, image.Height + 1);
+            g.Dispose();
+            sourceImage.Dispose();
             return image;
         }
     }

@@ -45,13 +45,30 @@ namespace Tests
             }
         }
 
+        // SRC holds a.jpg and b.png, listed in that order.
+        private string AlbumSource()
+        {
+            string src = Path.Combine(dir, "src");
+            Directory.CreateDirectory(src);
+            File.Move(Picture("a.jpg", ImageFormat.Jpeg), Path.Combine(src, "a.jpg"));
+            File.Move(Picture("b.png", ImageFormat.Png), Path.Combine(src, "b.png"));
+            return src;
+        }
+
         [Fact]
-        public void BlackAndWhiteWeighsTheChannels()
+        public void BlackAndWhiteWeighsTheChannelsAndKeepsTransparency()
         {
             string file = Picture("bw.png", ImageFormat.Png);
             Run("--bw", file);
             using (var img = new Bitmap(file))
                 Assert.Equal(Color.FromArgb(124, 124, 124).ToArgb(), img.GetPixel(10, 10).ToArgb());
+
+            string clear = Path.Combine(dir, "clear.png");
+            using (var b = new Bitmap(2, 2))
+                b.Save(clear, ImageFormat.Png);
+            Run("--bw", clear);
+            using (var img = new Bitmap(clear))
+                Assert.Equal(0, img.GetPixel(0, 0).A);
         }
 
         [Fact]
@@ -75,12 +92,9 @@ namespace Tests
         [Fact]
         public void AlbumCopiesThumbsAndLinksEveryImage()
         {
-            string src = Path.Combine(dir, "src");
+            string src = AlbumSource();
             string dest = Path.Combine(dir, "dest");
-            Directory.CreateDirectory(src);
             Directory.CreateDirectory(dest);
-            File.Move(Picture("a.jpg", ImageFormat.Jpeg), Path.Combine(src, "a.jpg"));
-            File.Move(Picture("b.png", ImageFormat.Png), Path.Combine(src, "b.png"));
             File.Copy(Path.Combine("..", "..", "..", "..", "..", "001_ait", "ait.config"), Path.Combine(dir, "ait.config"));
             Environment.SetEnvironmentVariable("USERHOME", dir);
 
@@ -103,6 +117,24 @@ namespace Tests
             Assert.DoesNotContain("Original\\3.jpg", html);
             Assert.Contains("Album generation time", html);
             Assert.Contains("Album generated with", html);
+        }
+
+        [Fact]
+        public void AlbumOutlivesAnOriginalThatCannotBeCopied()
+        {
+            string src = AlbumSource();
+            string dest = Path.Combine(dir, "dest");
+            // Another program holds b.png with no sharing, so the copy thread fails on it.
+            using (new FileStream(Path.Combine(src, "b.png"), FileMode.Open, FileAccess.Read, FileShare.None))
+            {
+                Run("--album", src, dest);
+                string first = Path.Combine(dest, "Original", "1.jpg");
+                for (int wait = 0; wait < 100 && !File.Exists(first); wait++)
+                    Thread.Sleep(50);
+                Thread.Sleep(500);
+            }
+            Assert.True(File.Exists(Path.Combine(dest, "Original", "1.jpg")));
+            Assert.False(File.Exists(Path.Combine(dest, "Original", "2.jpg")));
         }
 
         [Fact]
