@@ -24,6 +24,8 @@ Public Class cCrop
 
         ' Draw the specified section of the source bitmap to the new one
         g.DrawImage(fullsizeimage, 0, 0, srcRect, GraphicsUnit.Pixel)
+        g.Dispose()
+        fullsizeimage.Dispose()
 
         Return bmp
 

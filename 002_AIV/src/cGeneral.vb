@@ -4,7 +4,7 @@ Public Class cGeneral
 
     Sub SaveImage(ByVal img As PictureBox, ByVal fname As String, ByVal type As System.Drawing.Imaging.ImageFormat)
 
-        img.CreateGraphics()
+        img.CreateGraphics().Dispose()
 
         Dim imgCopy As Image
 
@@ -43,7 +43,7 @@ Public Class cGeneral
             img.Load()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -60,9 +60,10 @@ Public Class cGeneral
                 ' The weights sum to 1, so white stays 255; e.g. R=200, G=100, B=0 gives 60+59+0 =
                 ' 119.
                 Dim grayScale As Integer = CInt(pixel.R * 0.3 + pixel.G * 0.59 + pixel.B * 0.11)
-                output.SetPixel(i, j, Color.FromArgb(grayScale, grayScale, grayScale))
+                output.SetPixel(i, j, Color.FromArgb(pixel.A, grayScale, grayScale, grayScale))
             Next
         Next
         output.Save(BWimg)
+        output.Dispose()
     End Sub
 End Class

@@ -75,14 +75,24 @@ Public Class AIVTests
     End Sub
 
     <Fact>
-    Public Sub BlackAndWhiteShowsTheGreyPicture()
+    Public Sub BlackAndWhiteShowsTheGreyPictureAndKeepsTransparency()
         Environment.SetEnvironmentVariable("TEMP", dir)
+        Dim clear As String = IO.Path.Combine(dir, "clear.png")
+        Using b As New Bitmap(2, 2)
+            b.Save(clear, Imaging.ImageFormat.Png)
+        End Using
         Dim box As New PictureBox With {.Image = Image.FromFile(PictureFile("bw.png"))}
-        Call New AIV.cGeneral().BW(box)
+        Dim glass As New PictureBox With {.Image = Image.FromFile(clear)}
+        ' An error shows a message box; closed, it fails the test instead of hanging it.
+        Using MessageBoxCloser()
+            Call New AIV.cGeneral().BW(box)
+            Call New AIV.cGeneral().BW(glass)
+        End Using
         Dim shown As New Bitmap(box.Image)
         ' Red 255 weighs 0.3: 76.5, rounded to even; blue 255 weighs 0.11: 28.05.
         Assert.Equal(Color.FromArgb(76, 76, 76).ToArgb(), shown.GetPixel(10, 10).ToArgb())
         Assert.Equal(Color.FromArgb(28, 28, 28).ToArgb(), shown.GetPixel(75, 75).ToArgb())
+        Assert.Equal(0, New Bitmap(glass.Image).GetPixel(0, 0).A)
     End Sub
 
 End Class
