@@ -22,6 +22,7 @@ namespace General
             int y = ilist.ImageSize.Height;
 
             thumbnail = Resize(origianl, x, y);
+            origianl.Dispose();
 
             return thumbnail;
         }
@@ -34,6 +35,7 @@ namespace General
             Graphics objGraphic = Graphics.FromImage(objImage);
             // The original is stretched to the bitmap's size, so its aspect ratio is not kept.
             objGraphic.DrawImage(Original, 0, 0, objImage.Width + 1, objImage.Height + 1);
+            objGraphic.Dispose();
 
             Image result = objImage;
             return result;
