@@ -124,16 +124,16 @@ namespace Tests
         {
             string src = AlbumSource();
             string dest = Path.Combine(dir, "dest");
+            string first = Path.Combine(dest, "Original", "1.jpg");
             // Another program holds b.png with no sharing, so the copy thread fails on it.
             using (new FileStream(Path.Combine(src, "b.png"), FileMode.Open, FileAccess.Read, FileShare.None))
             {
                 Run("--album", src, dest);
-                string first = Path.Combine(dest, "Original", "1.jpg");
                 for (int wait = 0; wait < 100 && !File.Exists(first); wait++)
                     Thread.Sleep(50);
                 Thread.Sleep(500);
             }
-            Assert.True(File.Exists(Path.Combine(dest, "Original", "1.jpg")));
+            Assert.True(File.Exists(first));
             Assert.False(File.Exists(Path.Combine(dest, "Original", "2.jpg")));
         }
 
