@@ -45,8 +45,7 @@ namespace ait
             // The collection is 1-based, so indices run from 1 to the count inclusive.
             cDir InDir = new cDir(_AlbumPath);
             _ImageCount = InDir.ImageFileCount;
-            var loopTo = InDir.ImageFileCount;
-            for (int i = 1; i <= loopTo; i++)
+            for (int i = 1; i <= InDir.ImageFileCount; i++)
                 _ImageCollectionOfFilenames.Add(InDir[i]);
         }
 
@@ -58,8 +57,7 @@ namespace ait
         {
             try
             {
-                var loopTo = _ImageCollectionOfFilenames.Count;
-                for (int i = 1; i <= loopTo; i++)
+                for (int i = 1; i <= _ImageCollectionOfFilenames.Count; i++)
                     File.Copy(Conversions.ToString(_ImageCollectionOfFilenames[i]), _AlbumDir + @"Original\" + i.ToString() + ".jpg", true);
             }
             catch (Exception ex)
@@ -76,10 +74,6 @@ namespace ait
         {
             try
             {
-                string Title = title;
-                string Author = author;
-                bool DoBranding = branding;
-                bool Dated = AddDate;
                 // Both folders must exist before the copy thread and the thumbnail loop write into
                 // them.
                 if (!Directory.Exists(_AlbumDir + @"Thumbs"))
@@ -94,8 +88,7 @@ namespace ait
                 copyThread.Start();
                 Console.WriteLine("Generating thumbnails. Please wait.");
                 int i;
-                var loopTo = _ImageCollectionOfFilenames.Count;
-                for (i = 1; i <= loopTo; i++)
+                for (i = 1; i <= _ImageCollectionOfFilenames.Count; i++)
                 {
                     var img = Thumbs.GenerateThumb(Conversions.ToString(_ImageCollectionOfFilenames[i]));
                     // Saved without a format argument, so the encoding follows the Image default
@@ -107,14 +100,13 @@ namespace ait
                 Console.WriteLine("Writing html.");
                 var xw = new StreamWriter(_AlbumDir + _AlbumFileName);
                 // Title and author are inserted into the markup as they are, without escaping.
-                xw.Write("\r\n<html>\r\n<head>\r\n<meta name=\"AUTHOR\" content=\"" + Author + "\">\r\n<title>" + Title + "</title>\r\n</head>\r\n<body>\r\n");
+                xw.Write("\r\n<html>\r\n<head>\r\n<meta name=\"AUTHOR\" content=\"" + author + "\">\r\n<title>" + title + "</title>\r\n</head>\r\n<body>\r\n");
                 xw.Write("<center>\r\n");
-                xw.Write("<h1>" + Title + "</h1>\r\n");
+                xw.Write("<h1>" + title + "</h1>\r\n");
                 string IMGUrl;
                 string THUMBUrl;
-                var loopTo1 = _ImageCount;
                 // Uses the count taken at construction, which equals the collection size.
-                for (i = 1; i <= loopTo1; i++)
+                for (i = 1; i <= _ImageCount; i++)
                 {
                     THUMBUrl = "\"Thumbs\\" + i.ToString() + ".jpg\"";
                     IMGUrl = "\"Original\\" + i.ToString() + ".jpg\"";
@@ -122,13 +114,13 @@ namespace ait
                 }
 
                 xw.Write("</center>\r\n");
-                if (Dated)
+                if (AddDate)
                 {
                     // The paragraph opened here is closed only by the branding line.
                     xw.Write("<p>Album generation time: " + DateTime.Now.ToString() + "<br>\r\n");
                 }
 
-                if (DoBranding)
+                if (branding)
                 {
                     xw.Write("<b>Album generated with</b>" + "<a href=\"http://imagetool.example/aiv.html\"> aittool</a></p>\r\n");
                 }
@@ -138,8 +130,7 @@ namespace ait
             }
             catch (Exception ex)
             {
-                var ex1 = ex;
-                Console.WriteLine(ex1.Message);
+                Console.WriteLine(ex.Message);
             }
         }
 

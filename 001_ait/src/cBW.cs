@@ -30,11 +30,9 @@ namespace ait
                 int x;
                 int y;
                 int p;
-                int loopTo;
-                int loopTo1;
-                for (y = 0, loopTo = image.Height - 1; y <= loopTo; y++)
+                for (y = 0; y < image.Height; y++)
                 {
-                    for (x = 0, loopTo1 = image.Width - 1; x <= loopTo1; x++)
+                    for (x = 0; x < image.Width; x++)
                     {
                         var c = image.GetPixel(x, y);
                         // Weighted luma; for example R=200, G=100, B=50 gives 60+59+5.5=124.5,
@@ -50,8 +48,7 @@ namespace ait
             }
             catch (Exception ex)
             {
-                var ex1 = ex;
-                Console.WriteLine(ex1.Message);
+                Console.WriteLine(ex.Message);
             }
         }
     }

@@ -27,19 +27,18 @@ namespace ait
             {
                 int y;
                 int x;
-                int p;
-                int loopTo;
-                int loopTo1;
-                p = _image.Height;
-                y = _image.Width;
+                int height;
+                int width;
+                height = _image.Height;
+                width = _image.Width;
                 var c = Color.FromName(co);
-                var b = new Bitmap(y + (s * 2), p + (s * 2));
+                var b = new Bitmap(width + (s * 2), height + (s * 2));
                 // Format is captured before disposal so the file is saved in its original format.
                 var fmt = _image.RawFormat;
-                for (x = 0, loopTo = b.Height - 1; x <= loopTo; x++)
+                for (y = 0; y < b.Height; y++)
                 {
-                    for (y = 0, loopTo1 = b.Width - 1; y <= loopTo1; y++)
-                        b.SetPixel(y, x, c);
+                    for (x = 0; x < b.Width; x++)
+                        b.SetPixel(x, y, c);
                 }
 
                 // Matching DPI keeps DrawImage at the original pixel size instead of rescaling by
@@ -57,8 +56,7 @@ namespace ait
             }
             catch (Exception ex)
             {
-                var e = ex;
-                Console.WriteLine(e.Message);
+                Console.WriteLine(ex.Message);
             }
         }
     }

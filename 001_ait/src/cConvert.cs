@@ -25,8 +25,7 @@ namespace ait
             _image = Image.FromFile(ImageFileName);
             _imgformatasstring = imgFormat;
             {
-                var withBlock = imgFormat;
-                switch (withBlock ?? "")
+                switch (imgFormat)
                 {
                     case "png":
                     case "Png":
@@ -111,9 +110,8 @@ namespace ait
                 _image.Save(newFilename, _imgformat);
                 Console.WriteLine(newFilename + " saved ok.");
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                var ex1 = ex;
                 Console.WriteLine("Error when trying to convert image.");
             }
         }

@@ -17,75 +17,60 @@ namespace ait
         {
             _imageCollection = new Collection();
             _albumpath = Path;
-            FileInfo fi;
-            DirectoryInfo di;
             var top = new DirectoryInfo(Path);
-            di = new DirectoryInfo(Path);
-            var thumbs = new cThumbs(_albumpath);
             Console.WriteLine("Collecting images.");
             // The order is grouped by extension, then by folder, and album numbering follows it.
-            foreach (FileInfo _fi1 in di.GetFiles("*.jpg"))
+            foreach (FileInfo fi in top.GetFiles("*.jpg"))
             {
-                fi = _fi1;
                 _imageCollection.Add(fi.FullName);
             }
 
-            foreach (FileInfo _fi2 in di.GetFiles("*.png"))
+            foreach (FileInfo fi in top.GetFiles("*.png"))
             {
-                fi = _fi2;
                 _imageCollection.Add(fi.FullName);
             }
 
-            foreach (FileInfo _fi3 in di.GetFiles("*.bmp"))
+            foreach (FileInfo fi in top.GetFiles("*.bmp"))
             {
-                fi = _fi3;
                 _imageCollection.Add(fi.FullName);
             }
 
-            foreach (FileInfo _fi4 in di.GetFiles("*.gif"))
+            foreach (FileInfo fi in top.GetFiles("*.gif"))
             {
-                fi = _fi4;
                 _imageCollection.Add(fi.FullName);
             }
 
             // On Windows, "*.jpg" can also match .jpeg through short names, so a file may be
             // listed twice.
-            foreach (FileInfo _fi5 in di.GetFiles("*.jpeg"))
+            foreach (FileInfo fi in top.GetFiles("*.jpeg"))
             {
-                fi = _fi5;
                 _imageCollection.Add(fi.FullName);
             }
 
-            foreach (DirectoryInfo _di in top.GetDirectories("*"))
+            foreach (DirectoryInfo di in top.GetDirectories("*"))
             {
-                di = _di;
-                foreach (FileInfo _fi1 in di.GetFiles("*.jpg"))
+                foreach (FileInfo fi in di.GetFiles("*.jpg"))
                 {
-                    fi = _fi1;
                     _imageCollection.Add(fi.FullName);
                 }
 
-                foreach (FileInfo _fi2 in di.GetFiles("*.png"))
+                foreach (FileInfo fi in di.GetFiles("*.png"))
                 {
-                    fi = _fi2;
                     _imageCollection.Add(fi.FullName);
                 }
 
-                foreach (FileInfo _fi3 in di.GetFiles("*.bmp"))
+                foreach (FileInfo fi in di.GetFiles("*.bmp"))
                 {
-                    fi = _fi3;
                     _imageCollection.Add(fi.FullName);
                 }
 
-                foreach (FileInfo _fi4 in di.GetFiles("*.gif"))
+                foreach (FileInfo fi in di.GetFiles("*.gif"))
                 {
-                    fi = _fi4;
                     _imageCollection.Add(fi.FullName);
                 }
 
-                foreach (FileInfo _fi5 in di.GetFiles("*.jpeg"))
+                foreach (FileInfo fi in di.GetFiles("*.jpeg"))
                 {
-                    fi = _fi5;
                     _imageCollection.Add(fi.FullName);
                 }
             }

@@ -21,7 +21,6 @@ namespace ait
 
         private void ReadSettings()
         {
-            string s = "";
             // If USERHOME is unset, the path becomes relative, starting with a backslash.
             string settingsFile = Environment.GetEnvironmentVariable("USERHOME");
             settingsFile = settingsFile + @"\ait.config";
@@ -60,8 +59,7 @@ namespace ait
             }
             catch (Exception ex)
             {
-                var ex1 = ex;
-                Console.WriteLine(ex1.Message);
+                Console.WriteLine(ex.Message);
             }
         }
 

@@ -28,13 +28,12 @@ namespace ait
             try
             {
                 int height;
-                int x;
-                int y;
-                x = _image.Width;
+                int width;
+                width = _image.Width;
                 height = _image.Height;
-                y = (int)Math.Round(p / 100d * x);
+                width = (int)Math.Round(p / 100d * width);
                 height = (int)Math.Round(p / 100d * height);
-                var resized = Resize(y, height);
+                var resized = Resize(width, height);
                 _image.Dispose();
                 _image = resized;
                 Save();
@@ -42,8 +41,7 @@ namespace ait
             }
             catch (Exception ex)
             {
-                var e = ex;
-                Console.WriteLine(e.Message);
+                Console.WriteLine(ex.Message);
             }
         }
 

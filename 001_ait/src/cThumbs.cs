@@ -28,7 +28,7 @@ namespace ait
             int thumbWidth = maxWidthInPx;
             // Scale is rounded to a whole percent first; a 1000x750 source gives 13%, so the
             // height is 98 rather than 96.
-            int scalePercent = (int)Math.Round(System.Convert.ToDouble(thumbWidth) / sourceImage.Width * 100);
+            int scalePercent = (int)Math.Round((double)thumbWidth / sourceImage.Width * 100);
             int thumbHeight = (int)Math.Round(scalePercent / 100d * height);
             image = new Bitmap(thumbWidth, thumbHeight);
             g = Graphics.FromImage(image);

@@ -37,7 +37,7 @@ namespace ait
             try
             {
                 var action = args[0];
-                switch (action ?? "")
+                switch (action)
                 {
                     case "--scale":
                         {
@@ -99,8 +99,7 @@ namespace ait
             }
             catch (Exception ex)
             {
-                var ex1 = ex;
-                Console.WriteLine("\r\nError: " + ex1.Message);
+                Console.WriteLine("\r\nError: " + ex.Message);
                 Help();
             }
         }
