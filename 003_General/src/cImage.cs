@@ -16,13 +16,13 @@ namespace General
         public Image GenerateThumbnail(string filename, ImageList ilist)
         {
             Image thumbnail = null;
-            Image origianl = Image.FromFile(filename);
+            Image original = Image.FromFile(filename);
 
             int x = ilist.ImageSize.Width;
             int y = ilist.ImageSize.Height;
 
-            thumbnail = Resize(origianl, x, y);
-            origianl.Dispose();
+            thumbnail = Resize(original, x, y);
+            original.Dispose();
 
             return thumbnail;
         }
@@ -37,8 +37,7 @@ namespace General
             objGraphic.DrawImage(Original, 0, 0, objImage.Width + 1, objImage.Height + 1);
             objGraphic.Dispose();
 
-            Image result = objImage;
-            return result;
+            return objImage;
         }
 
         public void CopyToClipboard(PictureBox pbox)
