@@ -31,15 +31,14 @@ namespace Album
             this._ImageCount = Imglist.Images.Count;
             this._bgcolor = bg;
             this._fgcolor = fg;
-            // With an empty list this is -1, so the loop adds nothing and the album has no images.
-            int lastIndex = checked(this._ImageCount - 1);
-            for (int i = 0; i <= lastIndex; i = checked(i + 1))
+            // With an empty list the loop adds nothing and the album has no images.
+            for (int i = 0; i < this._ImageCount; i++)
             {
                 this._ImageCollection.Add(Imglist.Images[i]);
             }
         }
 
-        private void prg()
+        private void ShowProgress()
         {
             fProgress progress = new fProgress();
             progress.ShowDialog();
@@ -56,10 +55,6 @@ namespace Album
                 {
                     string bgHtml = ColorTranslator.ToHtml(this._bgcolor);
                     string fgHtml = ColorTranslator.ToHtml(this._fgcolor);
-                    string albumTitle = title;
-                    string albumAuthor = author;
-                    bool addBranding = branding;
-                    bool addDate = AddDate;
                     // The folder names are joined straight onto the album path, so that path must
                     // end with a backslash for the folders to sit inside it.
                     if (!Directory.Exists(this._AlbumPath + @"Thumbs"))
@@ -70,16 +65,14 @@ namespace Album
                     {
                         Directory.CreateDirectory(this._AlbumPath + @"Original");
                     }
-                    int lastThumb = this._ImageCollection.Count - 1;
-                    for (int i = 0; i <= lastThumb; i++)
+                    for (int i = 0; i < this._ImageCollection.Count; i++)
                     {
                         // Each image is saved at the size the ImageList holds it, so the thumbnail
                         // size is whatever the list was set to, named by its index, e.g. the third
                         // image becomes Thumbs\2.jpg.
                         this._ImageCollection[i].Save((this._AlbumPath + @"Thumbs\" + i.ToString() + ".jpg").Replace('\\', Path.DirectorySeparatorChar), ImageFormat.Jpeg);
                     }
-                    int lastOriginal = this._ImageCollection.Count - 1;
-                    for (int j = 0; j <= lastOriginal; j++)
+                    for (int j = 0; j < this._ImageCollection.Count; j++)
                     {
                         // File j is taken to be the source of image j, so the ListView items must
                         // be in the same order as the ImageList and at least as many, or the index
@@ -89,25 +82,24 @@ namespace Album
                     StreamWriter writer = new StreamWriter(this._AlbumPath + this._AlbumFileName);
                     // Title and author are written into the page without escaping, so any markup
                     // in them becomes part of the HTML.
-                    writer.Write("\r\n<html>\r\n<head>\r\n<meta name=\"AUTHOR\" content=\"" + albumAuthor + "\">\r\n<title>" + albumTitle + "</title>\r\n</head>\r\n<body bgcolor=\"" + bgHtml + "\" fgcolor=\"" + fgHtml + "\">\r\n");
+                    writer.Write("\r\n<html>\r\n<head>\r\n<meta name=\"AUTHOR\" content=\"" + author + "\">\r\n<title>" + title + "</title>\r\n</head>\r\n<body bgcolor=\"" + bgHtml + "\" fgcolor=\"" + fgHtml + "\">\r\n");
                     writer.Write("<center>\r\n");
-                    writer.Write(("<font color=" + fgHtml + ">\r\n"));
-                    writer.Write("<h1>" + albumTitle + "</h1>\r\n");
-                    int lastLink = this._ImageCollection.Count - 1;
-                    for (int k = 0; k <= lastLink; k++)
+                    writer.Write("<font color=" + fgHtml + ">\r\n");
+                    writer.Write("<h1>" + title + "</h1>\r\n");
+                    for (int k = 0; k < this._ImageCollection.Count; k++)
                     {
                         // The links use the same index names as the saved files, so thumbnail k
                         // opens Original\k.jpg in a new window.
                         string thumbSrc = "\"Thumbs\\" + k.ToString() + ".jpg\"";
                         string originalHref = "\"Original\\" + k.ToString() + ".jpg\"";
-                        writer.Write(("<a href=" + originalHref + " target=\"_blank\"><img src=" + thumbSrc + "></a>\r\n"));
+                        writer.Write("<a href=" + originalHref + " target=\"_blank\"><img src=" + thumbSrc + "></a>\r\n");
                     }
                     writer.Write("</center>\r\n");
-                    if (addDate)
+                    if (AddDate)
                     {
-                        writer.Write(("<p>Album generation time: " + DateTime.Now.ToString() + "</p>\r\n"));
+                        writer.Write("<p>Album generation time: " + DateTime.Now.ToString() + "</p>\r\n");
                     }
-                    if (addBranding)
+                    if (branding)
                     {
                         writer.Write("<b>Album generated with AIV - An Image Viewer</b>\r\n");
                     }
@@ -117,12 +109,10 @@ namespace Album
                     // Set only after the page has been written and closed without error.
                     this._Ready = true;
                 }
-                catch (Exception ex)
+                catch (Exception)
                 {
-                    // Any exception from the album steps stops generation here and is recorded
-                    // then cleared at once, so the caller sees no error and IsReady stays false.
-                    Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
-                    Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
+                    // Any exception from the album steps stops generation here, so the caller
+                    // sees no error and IsReady stays false.
                 }
             }
         }
